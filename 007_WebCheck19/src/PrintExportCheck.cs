@@ -1,0 +1,16 @@
+using Microsoft.VisualBasic;
+using System.IO.Ports;
+using System.Windows.Forms;
+using Gma.QrCodeNet.Encoding;
+using System.ServiceProcess;
+
+namespace WebCheck19
+{
+    partial class PrintExportCheck
+    {
+        /// <summary>
+        /// FormatNumber keeps one decimal digit using the current culture's separators.
+        /// </summary>
+        private string Okruglit(string m) => All.Bablo(Strings.FormatNumber(All.StrToDouble(m), 1), true);
+    }
+}

@@ -1,0 +1,18 @@
+using System.Windows.Forms;
+using Microsoft.VisualBasic;
+using WebCheck7.My;
+using WebCheck7.UnixChecks;
+using WindowsFormsApp3;
+
+namespace WebCheck7
+{
+    internal partial class FormPrint : Form
+    {
+        private string Okruglit(string m)
+        {
+            // FormatNumber keeps one decimal place; leading zero, negative sign style and digit
+            // grouping follow regional settings.
+            return All.Bablo(Strings.FormatNumber(All.StrToDouble(m), 1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault), true);
+        }
+    }
+}

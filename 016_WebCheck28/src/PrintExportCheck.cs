@@ -1,0 +1,13 @@
+using Microsoft.VisualBasic;
+
+namespace WebCheck28
+{
+    internal partial class PrintExportCheck
+    {
+        private string Okruglit(string m)
+        {
+            // FormatNumber rounds to one decimal using regional settings before money formatting.
+            return All.Bablo(Strings.FormatNumber((object)All.StrToDouble(m), 1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault), true);
+        }
+    }
+}

@@ -1,0 +1,16 @@
+namespace CalleRa
+{
+    internal partial class FormPrint : System.Windows.Forms.Form
+    {
+        #region Functions
+
+        private string Okruglit(string m)
+        {
+            object result = All.Bablo(Microsoft.VisualBasic.Strings.FormatNumber(All.StrToDouble(m), 1, Microsoft.VisualBasic.TriState.UseDefault, Microsoft.VisualBasic.TriState.UseDefault, Microsoft.VisualBasic.TriState.UseDefault), true);
+
+            return (string)result;
+        }
+
+        #endregion
+    }
+}

@@ -1,0 +1,26 @@
+using Microsoft.VisualBasic;
+using System.Data.SQLite;
+using System.Net.Http;
+using Ionic.Zip;
+using iTextSharp.text.pdf;
+using iTextSharp.text;
+using WebCheck15;
+using static WebCheck15.fmEDITOR_Export;
+using static WebCheck15.Globals;
+using Newtonsoft.Json;
+using Newtonsoft.Json.Linq;
+using Newtonsoft.Json.Converters;
+namespace WebCheck15
+{
+	internal partial class PrintExportCheck
+	{
+        /// <summary>
+        /// Rounds the string amount to one decimal place; FormatNumber rounds rather than
+        /// truncates, so 12.36 becomes "12.4" before formatting.
+        /// </summary>
+        private string Okruglit(string m)
+        {
+            return All.Bablo(Strings.FormatNumber(All.StrToDouble(m), 1), true);
+        }
+    }
+}

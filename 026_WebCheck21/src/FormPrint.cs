@@ -1,0 +1,19 @@
+using System.Windows.Forms;
+using Microsoft.VisualBasic;
+using Microsoft.VisualBasic.CompilerServices;
+
+namespace WebCheck21
+{
+    internal partial class FormPrint : Form
+    {
+        /// <summary>
+        /// Rounds a text amount to one decimal place, then passes it to All.Bablo with true.
+        /// </summary>
+        private string Okruglit(string m)
+        {
+            // FormatNumber uses the current culture's separators, so the text handed to Bablo
+            // depends on locale.
+            return WebCheck21.All.Bablo(Strings.FormatNumber((object)WebCheck21.All.StrToDouble(m), 1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault), true);
+        }
+    }
+}

@@ -1,0 +1,30 @@
+using System.Drawing.Drawing2D;
+using System.Drawing.Imaging;
+using System.Drawing.Printing;
+using System.Runtime.CompilerServices;
+using System.Windows.Forms;
+using Microsoft.VisualBasic;
+using Microsoft.VisualBasic.CompilerServices;
+using Microsoft.VisualBasic.FileIO;
+using Newtonsoft.Json;
+using WebCheck23.My;
+using WebCheck23.Properties;
+namespace WebCheck23
+{
+	[DesignerGenerated]
+	internal partial class FormPrint : Form
+	{
+        /// <summary>
+        /// Takes an amount as text and returns it rounded to one decimal place, then passed through
+        /// All.Bablo with true for printing.
+        /// </summary>
+        private string Okruglit(string m)
+        {
+            // Strings.FormatNumber with 1 keeps exactly one digit after the decimal separator, so
+            // 12.46 becomes "12.5".
+            return All.Bablo(Strings.FormatNumber((object)All.StrToDouble(m), 1), true);
+        }
+
+
+	}
+}

@@ -1,0 +1,15 @@
+using Microsoft.VisualBasic;
+using Microsoft.VisualBasic.CompilerServices;
+using System.Windows.Forms;
+
+namespace WebCheck14
+{
+    [DesignerGenerated]
+    internal partial class FormPrint : Form
+    {
+        private string Okruglit(string m)
+        {
+            return All.Bablo(Strings.FormatNumber(All.StrToDouble(m), 1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault), true);
+        }
+    }
+}
