@@ -1,9 +1,5 @@
-using System.Data.SQLite;
 using Newtonsoft.Json;
 using Newtonsoft.Json.Linq;
-using Amazon;
-using Amazon.S3;
-using Amazon.S3.Model;
 using Microsoft.VisualBasic;
 
 namespace WebCheck12

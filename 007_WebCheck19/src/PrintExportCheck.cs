@@ -1,7 +1,6 @@
 using Microsoft.VisualBasic;
 using System.IO.Ports;
 using System.Windows.Forms;
-using Gma.QrCodeNet.Encoding;
 using System.ServiceProcess;
 
 namespace WebCheck19

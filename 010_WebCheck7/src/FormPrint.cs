@@ -1,8 +1,5 @@
 using System.Windows.Forms;
 using Microsoft.VisualBasic;
-using WebCheck7.My;
-using WebCheck7.UnixChecks;
-using WindowsFormsApp3;
 
 namespace WebCheck7
 {

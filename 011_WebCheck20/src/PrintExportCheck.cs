@@ -1,4 +1,3 @@
-using System.Data.SQLite;
 using Microsoft.VisualBasic;
 using WebCheck20; 
 

@@ -1,7 +1,5 @@
 using System.Windows.Forms;
 using System.Drawing.Drawing2D;
-using iTextSharp.text;
-using iTextSharp.text.pdf;
 using Microsoft.VisualBasic;
 using Microsoft.VisualBasic.CompilerServices;
 

@@ -1,5 +1,3 @@
-using TaxGrpc;
-using static WebCheck25.DataConect;
 using System.Net.NetworkInformation;
 
 using System.Drawing.Imaging;

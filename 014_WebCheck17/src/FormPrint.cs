@@ -1,7 +1,5 @@
 using System.Drawing.Printing;
 using System.Windows.Forms;
-using EUSignCPWebCheck;
-using WebCheck17.My;
 
 namespace WebCheck17
 {

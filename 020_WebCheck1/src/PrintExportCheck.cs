@@ -1,10 +1,7 @@
 using System.Data.OleDb;
-using System.Data.SQLite;
 using System.Windows.Forms;
 using Microsoft.VisualBasic;
 
-using iTextSharp.text;
-using iTextSharp.text.pdf;
 
 namespace WebCheck1
 {

@@ -1,9 +1,7 @@
-using System.Data.SQLite;
 using System.Windows.Forms;
 using System.Runtime.ExceptionServices;
 using Microsoft.VisualBasic;
-using WebCheck10.My;
-using static WebCheck10.All;
+using static All;
 using Newtonsoft.Json;
 
 namespace WebCheck10

@@ -1,11 +1,6 @@
 using System.Drawing.Imaging;
-using Gma.QrCodeNet.Encoding;
-using Gma.QrCodeNet.Encoding.Windows.Render;
-using iTextSharp.text;
-using iTextSharp.text.pdf;
 using Microsoft.VisualBasic;
 using Microsoft.VisualBasic.CompilerServices;
-using OfflineHelpers;
 
 namespace WebCheck22
 {

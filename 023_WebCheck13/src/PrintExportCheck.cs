@@ -1,6 +1,4 @@
 using Microsoft.VisualBasic;
-using iTextSharp.text;
-using iTextSharp.text.pdf;
 using System.Drawing.Drawing2D;
 
 namespace WebCheck13

@@ -2,7 +2,6 @@ namespace WebCheck15
 {
     using Microsoft.VisualBasic;
     using System.Drawing.Imaging;
-    using System.Data.SQLite;
     using System.Windows.Forms;
 
     internal partial class FormPrint : System.Windows.Forms.Form

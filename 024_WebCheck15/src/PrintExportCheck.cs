@@ -1,12 +1,6 @@
 using Microsoft.VisualBasic;
-using System.Data.SQLite;
 using System.Net.Http;
-using Ionic.Zip;
-using iTextSharp.text.pdf;
-using iTextSharp.text;
 using WebCheck15;
-using static WebCheck15.fmEDITOR_Export;
-using static WebCheck15.Globals;
 using Newtonsoft.Json;
 using Newtonsoft.Json.Linq;
 using Newtonsoft.Json.Converters;

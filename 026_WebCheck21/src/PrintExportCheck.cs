@@ -1,14 +1,8 @@
-using System.Data.SQLite;
 using System.Linq.Expressions;
 using System.Net.Http;
 using System.Net.Http.Headers;
 using System.Windows.Forms;
-using Gma.QrCodeNet.Encoding;
-using Gma.QrCodeNet.Encoding.Windows.Render;
-using iTextSharp.text;
-using iTextSharp.text.pdf;
 using Microsoft.VisualBasic;
-using Ionic.Zip;
 
 
 

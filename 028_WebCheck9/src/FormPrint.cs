@@ -1,5 +1,4 @@
 using System.Windows.Forms;
-using Gma.QrCodeNet.Encoding;
 using Microsoft.VisualBasic;
 using Microsoft.VisualBasic.CompilerServices;
 using WebCheck9;

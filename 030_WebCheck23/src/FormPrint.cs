@@ -7,8 +7,6 @@ using Microsoft.VisualBasic;
 using Microsoft.VisualBasic.CompilerServices;
 using Microsoft.VisualBasic.FileIO;
 using Newtonsoft.Json;
-using WebCheck23.My;
-using WebCheck23.Properties;
 namespace WebCheck23
 {
 	[DesignerGenerated]

@@ -1,6 +1,5 @@
 using Microsoft.VisualBasic;
 using Microsoft.VisualBasic.CompilerServices;
-using System.Data.SQLite;
 using System.Drawing.Imaging;
 using System.IO.Compression;
 using System.Runtime.CompilerServices;

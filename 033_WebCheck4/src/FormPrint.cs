@@ -1,7 +1,6 @@
 using System.Windows.Forms;
-using WebCheck4.Properties;
 using Microsoft.VisualBasic;
-using static WebCheck4.All;
+using static All;
 
 namespace WebCheck4
 {

@@ -1,4 +1,3 @@
-using System.Data.SQLite;
 using System.IO.Compression;
 using System.Net.Http;
 using System.Runtime.CompilerServices;
@@ -7,7 +6,6 @@ using System.Windows.Forms;
 using Microsoft.VisualBasic;
 using Microsoft.VisualBasic.CompilerServices;
 using Newtonsoft.Json;
-using TaxGrpc;
 
 namespace WebCheck4
 {
