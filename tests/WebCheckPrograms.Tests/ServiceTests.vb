@@ -49,8 +49,9 @@ Public Class ServiceTests
             server.Settings("[Fns]" & vbLf & "1=4000000001" & vbLf & "[4000000001]" & vbLf & "Pull=1" & vbLf & "TIN=111" & vbLf &
                             "Path=" & base & vbLf & "OfflineMin=3" & vbLf & "OfflineMax=4" & vbLf & "shiftclosetime=-1")
             Run(1, Sub()
-                       Assert.True(FiscalServer.WaitFor(Function() server.Printed().Length >= 3, 10))
-                       Assert.Equal({"77", "1", "2", "3"}, File.ReadAllLines(Path.Combine(base, "OfflineNumbers.txt")))
+                       Dim numbers As String = Path.Combine(base, "OfflineNumbers.txt")
+                       Assert.True(FiscalServer.WaitFor(Function() File.ReadAllLines(numbers).Length >= 4, 10))
+                       Assert.Equal({"77", "1", "2", "3"}, File.ReadAllLines(numbers))
                    End Sub)
         End Using
     End Sub
