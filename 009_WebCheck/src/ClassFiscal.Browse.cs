@@ -23,9 +23,11 @@ namespace WebCheck
                     string fn = settings["Fns", i.ToString()];
                     if (fn == "" || fn.ToLower() == "del") continue;
                     JObject state = Send(new { Command = "State", FN = fn });
-                    list.Items.Add(new ListViewItem(state == null
-                        ? new[] { fn, settings.ItemFN(fn, "TIN"), message, "", "" }
-                        : new[] { fn, settings.ItemFN(fn, "TIN"), (string)state["Name"], (string)state["Address"], (bool)state["ShiftOpen"] ? "відкрита" : "закрита" }));
+                    ListViewItem row = list.Items.Add(fn);
+                    row.SubItems.Add(settings.ItemFN(fn, "TIN"));
+                    row.SubItems.AddRange(state == null
+                        ? new[] { message, "", "" }
+                        : new[] { (string)state["Name"], (string)state["Address"], (bool)state["ShiftOpen"] ? "відкрита" : "закрита" });
                 }
                 form.Controls.Add(list);
                 form.ShowDialog();

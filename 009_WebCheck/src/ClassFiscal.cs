@@ -86,13 +86,14 @@ namespace WebCheck
                 return;
             }
             decimal cash = (decimal)state["Cash"];
+            string operatorId = Parameter(xml, "Operatorid");
             if (Parameter(xml, "shiftCashInOut") == "1" && cash > 0)
             {
-                JObject output = Send(new { Command = "ServiceOutput", FN = fn, Operatorid = Parameter(xml, "Operatorid"), Amount = cash });
+                JObject output = Send(new { Command = "ServiceOutput", FN = fn, Operatorid = operatorId, Amount = cash });
                 if (output == null) return;
                 fiscalNumber = (string)output["FiscalNumber"];
             }
-            JObject z = Send(new { Command = "ZReport", FN = fn, Operatorid = Parameter(xml, "Operatorid") });
+            JObject z = Send(new { Command = "ZReport", FN = fn, Operatorid = operatorId });
             if (z == null) return;
             fiscalNumber = (string)z["FiscalNumber"];
             shiftOpen = false;

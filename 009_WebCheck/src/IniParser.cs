@@ -28,10 +28,11 @@ namespace WebCheck
             foreach (string raw in File.ReadAllLines(path))
             {
                 string line = raw.Trim();
+                int equals = line.IndexOf('=');
                 if (line.StartsWith("[") && line.EndsWith("]"))
                     section = Section(line.Substring(1, line.Length - 2).Trim());
-                else if (!line.StartsWith(";") && line.IndexOf('=') > 0)
-                    section[line.Substring(0, line.IndexOf('=')).Trim()] = line.Substring(line.IndexOf('=') + 1).Trim();
+                else if (!line.StartsWith(";") && equals > 0)
+                    section[line.Substring(0, equals).Trim()] = line.Substring(equals + 1).Trim();
             }
             return true;
         }
