@@ -442,8 +442,8 @@ Public Class Service1
 
     ''' <summary>
     ''' Reads settings.ini under MyDoc()\WebCheck, taking Fns keys 1 to IndexMaxFn and skipping
-    ''' "del" entries and registers with On=0. Always returns True; if parsing fails the lists stay
-    ''' empty and no group timer starts.
+    ''' "del", blank, "0" and non-numeric entries and registers with On=0. Always returns True; if
+    ''' parsing fails the lists stay empty and no group timer starts.
     ''' </summary>
     Private Function LoadPull() As Boolean
         Dim p As String = MyDoc() + "\WebCheck\settings.ini"
@@ -453,7 +453,7 @@ Public Class Service1
             For j As Integer = 1 To s.IndexMaxFn()
                 Thread.Yield()
                 If s("Fns", j.ToString).Trim.ToLower = "del" Then Continue For
-                If s("Fns", j.ToString).Trim.ToLower Then
+                If Val(s("Fns", j.ToString)) <> 0 Then
                     Fn = s("Fns", j.ToString()).Trim
                     If s.ItemFN(Fn, "On") = "0" Then Continue For
                     Dim jj As String = s.ItemFN(Fn, "Pull")

@@ -488,8 +488,7 @@ Public Class Form1
 
     ''' <summary>
     ''' Reads Fns entries 1 to IndexMaxFn from settings.ini. An entry is skipped when it is "del",
-    ''' when CBool gives False (for example "0"), or when the register's On is "0". Any other value
-    ''' must be acceptable to CBool, or the call throws.
+    ''' blank, "0" or not a number, or when the register's On is "0".
     ''' </summary>
     Private Function LoadPull() As Boolean
         Dim eStartTimer = Now
@@ -503,7 +502,7 @@ Public Class Form1
                 Application.DoEvents()
 
                 If ini("Fns", i.ToString).Trim.ToLower = "del" Then Continue For
-                If Not CBool(ini("Fns", i.ToString).Trim.ToLower) Then Continue For
+                If Val(ini("Fns", i.ToString)) = 0 Then Continue For
                 eFN = ini("Fns", i.ToString).Trim
                 If ini.ItemFN(eFN, "On") = "0" Then Continue For
                 Dim [eNum] As String

@@ -16,10 +16,10 @@ Public Class FormTests
     End Function
 
     <Fact>
-    Sub LoadsPoolOneTopsUpAKnownRegisterAndShowsErrWithoutTheServer()
+    Sub LoadsPoolOnePastABlankEntryTopsUpAKnownRegisterAndShowsErrWithoutTheServer()
         Dim base As String = Path.Combine(FiscalServer.WebCheckDir, "base")
         Using server As New FiscalServer(Registers)
-            server.Settings("[Fns]" & vbLf & "1=4000000001" & vbLf & "2=del" & vbLf & "3=4000000003" & vbLf &
+            server.Settings("[Fns]" & vbLf & "1=4000000001" & vbLf & "2=del" & vbLf & "3=" & vbLf & "4=4000000003" & vbLf &
                             "[4000000003]" & vbLf & "On=0" & vbLf & Register("2", base))
             Dim form As New Form1
             form.Show()

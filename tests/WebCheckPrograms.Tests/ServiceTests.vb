@@ -23,9 +23,9 @@ Public Class ServiceTests
     End Sub
 
     <Fact>
-    Sub ClosesAnOpenShiftOnceADayAfterShiftCloseTime()
+    Sub ClosesAnOpenShiftOnceADayAfterShiftCloseTimePastABlankEntry()
         Using server As New FiscalServer(Registers)
-            server.Settings("[Fns]" & vbLf & "1=4000000001" & vbLf & "2=4000000002" & vbLf &
+            server.Settings("[Fns]" & vbLf & "1=" & vbLf & "2=4000000001" & vbLf & "3=4000000002" & vbLf &
                             "[4000000001]" & vbLf & "shiftclosetime=-1" & vbLf & "shiftCashInOut=1" & vbLf &
                             "[4000000002]" & vbLf & "On=0" & vbLf & "shiftclosetime=-1")
             Run(0, Sub()
