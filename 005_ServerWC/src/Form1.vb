@@ -512,7 +512,6 @@ Public Class Form1
                     Numb = CInt([eNum])
                 End If
                 If Numb < 1 Or Numb > 3 Then Numb = 1
-                Numb = 1
 
 
                 All.Pull(Numb).AddFn(eFN, ini.ItemFN(eFN, "TIN"), ini.ItemFN(eFN, "Path"), ini.ItemFN(eFN, "OfflineMin"), ini.ItemFN(eFN, "OfflineMax"))
