@@ -14,7 +14,7 @@ namespace CalleRa
         {
             // FormatNumber groups digits by default, so the passed string may contain group
             // separators.
-            return All.Bablo(Microsoft.VisualBasic.Strings.FormatNumber((object)All.StrToDouble(m), 1, Microsoft.VisualBasic.TriState.UseDefault, Microsoft.VisualBasic.TriState.UseDefault, Microsoft.VisualBasic.TriState.UseDefault), true);
+            return All.Bablo(Microsoft.VisualBasic.Strings.FormatNumber(All.StrToDouble(m), 1, Microsoft.VisualBasic.TriState.UseDefault, Microsoft.VisualBasic.TriState.UseDefault, Microsoft.VisualBasic.TriState.UseDefault), true);
         }
     }
 }

@@ -13,6 +13,6 @@ namespace WebCheck
         /// FormatNumber rounds to one decimal and uses the current culture's separators, so Bablo
         /// receives culture-formatted text.
         /// </summary>
-        private string Okruglit(string m) => All.Bablo(Strings.FormatNumber((object)All.StrToDouble(m), 1), true);
+        private string Okruglit(string m) => All.Bablo(Strings.FormatNumber(All.StrToDouble(m), 1), true);
     }
 }

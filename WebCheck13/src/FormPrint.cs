@@ -13,7 +13,7 @@ namespace WebCheck13
         {
             // FormatNumber keeps one decimal, so 12.34 becomes "12.3"; UseDefault takes leading
             // zero, negative and grouping style from regional settings.
-            return All.Bablo(Strings.FormatNumber((object)All.StrToDouble(m), 1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault), true);
+            return All.Bablo(Strings.FormatNumber(All.StrToDouble(m), 1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault), true);
         }
     }
 }

@@ -13,7 +13,7 @@ namespace WebCheck21
         {
             // FormatNumber uses the current culture's separators, so the text handed to Bablo
             // depends on locale.
-            return All.Bablo(Strings.FormatNumber((object)All.StrToDouble(m), 1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault), true);
+            return All.Bablo(Strings.FormatNumber(All.StrToDouble(m), 1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault), true);
         }
     }
 }

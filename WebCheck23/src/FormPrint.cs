@@ -20,7 +20,7 @@ namespace WebCheck23
         {
             // Strings.FormatNumber with 1 keeps exactly one digit after the decimal separator, so
             // 12.46 becomes "12.5".
-            return All.Bablo(Strings.FormatNumber((object)All.StrToDouble(m), 1), true);
+            return All.Bablo(Strings.FormatNumber(All.StrToDouble(m), 1), true);
         }
 
 

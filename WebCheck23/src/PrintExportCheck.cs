@@ -22,7 +22,7 @@ namespace WebCheck23
         {
             // The UseDefault flags take leading zero, negative parentheses and digit grouping from
             // the current regional settings.
-            return All.Bablo(Strings.FormatNumber(RuntimeHelpers.GetObjectValue(All.StrToDouble(m)), 1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault), true);
+            return All.Bablo(Strings.FormatNumber(All.StrToDouble(m), 1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault), true);
         }
     }
 }

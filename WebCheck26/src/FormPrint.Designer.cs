@@ -9,7 +9,7 @@ namespace WebCheck26
     {
         private string Okruglit(string m)
         {
-            return All.Bablo(Strings.FormatNumber((object)All.StrToDouble(m), 1), true);
+            return All.Bablo(Strings.FormatNumber(All.StrToDouble(m), 1), true);
         }
     }
 }

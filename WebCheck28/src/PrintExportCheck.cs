@@ -7,7 +7,7 @@ namespace WebCheck28
         private string Okruglit(string m)
         {
             // FormatNumber rounds to one decimal using regional settings before money formatting.
-            return All.Bablo(Strings.FormatNumber((object)All.StrToDouble(m), 1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault), true);
+            return All.Bablo(Strings.FormatNumber(All.StrToDouble(m), 1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault), true);
         }
     }
 }

@@ -9,10 +9,8 @@ namespace WebCheck29
         /// </summary>
         private string Okruglit(string m)
         {
-            {
-                // FormatNumber with 1 keeps exactly one digit after the decimal point.
-                return All.Bablo(Strings.FormatNumber(All.StrToDouble(m), 1), true);
-            }
+            // FormatNumber with 1 keeps exactly one digit after the decimal point.
+            return All.Bablo(Strings.FormatNumber(All.StrToDouble(m), 1), true);
         }
     }
 }

@@ -11,7 +11,7 @@ namespace WebCheck30
   {
     private string Okruglit(string m)
     {
-      return All.Bablo(Strings.FormatNumber((object) All.StrToDouble(m), 1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault), true);
+      return All.Bablo(Strings.FormatNumber(All.StrToDouble(m), 1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault), true);
     }
   }
 }

@@ -19,7 +19,7 @@ namespace WebCheck4
 		{
 			// FormatNumber applies current-culture group separators and rounding, so the text
 			// All.Bablo receives depends on regional settings.
-			return All.Bablo(Conversions.ToString(Strings.FormatNumber(All.StrToDouble(m), 1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault)), true);
+			return All.Bablo(Strings.FormatNumber(All.StrToDouble(m), 1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault), true);
 		}
 	}
 }

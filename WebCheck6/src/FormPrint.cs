@@ -18,11 +18,9 @@ namespace WebCheck6
 		/// </summary>
 		private string Okruglit(string m)
 		{
-			string result = null;
 			// Strings.FormatNumber uses the current culture's separators, so the string handed on
 			// depends on locale.
-			result = All.Bablo(Strings.FormatNumber(All.StrToDouble(m), 1), true);
-			return result;
+			return All.Bablo(Strings.FormatNumber(All.StrToDouble(m), 1), true);
 		}
 	}
 }

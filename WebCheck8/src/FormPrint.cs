@@ -7,7 +7,7 @@ namespace WebCheck8
         {
             // FormatNumber rounds to one decimal, so "12.34" becomes "12.3"; grouping and negative
             // style follow regional settings.
-            return All.Bablo(Microsoft.VisualBasic.Strings.FormatNumber((object)All.StrToDouble(m), 1, Microsoft.VisualBasic.TriState.UseDefault, Microsoft.VisualBasic.TriState.UseDefault, Microsoft.VisualBasic.TriState.UseDefault), true);
+            return All.Bablo(Microsoft.VisualBasic.Strings.FormatNumber(All.StrToDouble(m), 1, Microsoft.VisualBasic.TriState.UseDefault, Microsoft.VisualBasic.TriState.UseDefault, Microsoft.VisualBasic.TriState.UseDefault), true);
         }
     }
 }
