@@ -475,9 +475,9 @@ Public Class Form1
     ''' day.
     ''' </summary>
     Private Sub ОновитиВсіФНToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ОновитиВсіФНToolStripMenuItem.Click
-        All.Pull(1).DayFnZerо()
-        All.Pull(2).DayFnZerо()
-        All.Pull(3).DayFnZerо()
+        All.Pull(1).DayFnZero()
+        All.Pull(2).DayFnZero()
+        All.Pull(3).DayFnZero()
 
     End Sub
 

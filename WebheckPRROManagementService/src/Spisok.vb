@@ -115,7 +115,7 @@ Friend Class Spisok
         Return r
     End Function
 
-    Friend Function DayFnZerо() As Boolean
+    Friend Function DayFnZero() As Boolean
         For j = 1 To SpC
             Sp(2, j) = "0"
         Next

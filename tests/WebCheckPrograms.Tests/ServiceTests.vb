@@ -72,7 +72,7 @@ Public Class ServiceTests
         Assert.Equal("0", list.ShiftDayFn("3", True))
         Assert.Equal(today, list.ShiftDayFn("3"))
         Assert.Equal("p3", list.PathFn("3").PathBase)
-        Assert.True(list.DayFnZerо())
+        Assert.True(list.DayFnZero())
         Assert.Equal("0", list.DayFn("2"))
     End Sub
 End Class
