@@ -122,13 +122,11 @@ Public Class Form1
 
         Dim inFn As rFN
 
-        Dim m As Integer = 1
         Dim eXMLsetT As String = ""
 
-        m = System.DateTime.Now.Year
         ' Each tick points the log at the current year's file and deletes the file from two years
         ' back. In 2025 it writes log_2025.txt, deletes log_2023.txt and keeps log_2024.txt.
-        All.Log.PathFile = All.MyDoc() & "\WebCheck\Temp\log_" & m.ToString & ".txt"
+        All.Log.PathFile = All.MyDoc() & "\WebCheck\Temp\log_" & System.DateTime.Now.Year.ToString & ".txt"
         ePath = All.MyDoc() & "\WebCheck\Temp\log_" & (System.DateTime.Now.Year - 2).ToString & ".txt"
         If System.IO.File.Exists(ePath) Then
             System.IO.File.Delete(ePath)
@@ -253,12 +251,10 @@ Public Class Form1
 
         Dim inFn As rFN
 
-        Dim m As Integer = 1
         Dim eXMLsetT As String = ""
 
 
-        m = System.DateTime.Now.Year
-        All.Log.PathFile = All.MyDoc() & "\WebCheck\Temp\log_" & m.ToString & ".txt"
+        All.Log.PathFile = All.MyDoc() & "\WebCheck\Temp\log_" & System.DateTime.Now.Year.ToString & ".txt"
 
         ePath = All.MyDoc() & "\WebCheck\Temp\log_" & (System.DateTime.Now.Year - 2).ToString & ".txt"
         If System.IO.File.Exists(ePath) Then
@@ -367,12 +363,10 @@ Public Class Form1
 
         Dim inFn As rFN
 
-        Dim m As Integer = 1
         Dim eXMLsetT As String = ""
 
 
-        m = System.DateTime.Now.Year
-        All.Log.PathFile = All.MyDoc() & "\WebCheck\Temp\log_" & m.ToString & ".txt"
+        All.Log.PathFile = All.MyDoc() & "\WebCheck\Temp\log_" & System.DateTime.Now.Year.ToString & ".txt"
 
         ePath = All.MyDoc() & "\WebCheck\Temp\log_" & (System.DateTime.Now.Year - 2).ToString & ".txt"
         If System.IO.File.Exists(ePath) Then
@@ -505,11 +499,11 @@ Public Class Form1
                 If Val(ini("Fns", i.ToString)) = 0 Then Continue For
                 eFN = ini("Fns", i.ToString).Trim
                 If ini.ItemFN(eFN, "On") = "0" Then Continue For
-                Dim [eNum] As String
-                [eNum] = ini.ItemFN(eFN, "Pull")
+                Dim ePull As String
+                ePull = ini.ItemFN(eFN, "Pull")
                 Dim Numb As Integer = 1
-                If IsNumeric([eNum]) Then
-                    Numb = CInt([eNum])
+                If IsNumeric(ePull) Then
+                    Numb = CInt(ePull)
                 End If
                 If Numb < 1 Or Numb > 3 Then Numb = 1
 

@@ -128,12 +128,10 @@ Public Class Service1
     ''' Timer1 serves group 1. Each tick handles one register, taken in turn by NextFn.
     ''' </summary>
     Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Elapsed
-        Dim tn As DateTime = DateTime.Now
-        Dim j As Integer = tn.Year
         Dim p As String
         ' One log file per year. The file from two years back is deleted, so in year Y only log_Y
         ' and log_(Y-1) remain.
-        Log.PathFile = MyDoc() + "\WebCheck\Temp\log_" + j.ToString + ".txt"
+        Log.PathFile = MyDoc() + "\WebCheck\Temp\log_" + DateTime.Now.Year.ToString + ".txt"
         p = MyDoc() + "\WebCheck\Temp\log_" + (DateTime.Now.Year - 2).ToString() + ".txt"
         If File.Exists(p) Then File.Delete(p)
 
@@ -149,24 +147,24 @@ Public Class Service1
                 If .StatusFN = "" Then
                     Dim FnS As String = Pull(1).NextFn
                     If FnS <> "" Then
-                        Dim xXMLs As String = "<InputParameters><Parameters FN='" & FnS & "' /></InputParameters>"
+                        Dim FnXML As String = "<InputParameters><Parameters FN='" & FnS & "' /></InputParameters>"
                         If CloseShift(FnS, 1) Then
                             .ServerSetGet.TypWork = 2019
-                            If .Initialization(xXMLs) Then
-                                Dim xxXMLs As String
+                            If .Initialization(FnXML) Then
+                                Dim ZReportXML As String
                                 ' shiftCashInOut = 1 in the register's settings adds
                                 ' shiftCashInOut='1' to the Z report parameters.
                                 If f.IntegerGetFn(FnS, "shiftCashInOut") = 1 Then
-                                    xxXMLs = "<InputParameters><Parameters FN='" & FnS & "' Operatorid='' shiftCashInOut='1'/></InputParameters>"
+                                    ZReportXML = "<InputParameters><Parameters FN='" & FnS & "' Operatorid='' shiftCashInOut='1'/></InputParameters>"
                                 Else
-                                    xxXMLs = "<InputParameters><Parameters FN='" & FnS & "' Operatorid=''/></InputParameters>"
+                                    ZReportXML = "<InputParameters><Parameters FN='" & FnS & "' Operatorid=''/></InputParameters>"
                                 End If
-                                .ReportZ(xxXMLs)
+                                .ReportZ(ZReportXML)
                                 ' The status logged is the one taken after ReportZ and before
                                 ' Finalization.
-                                Dim xxXML As String = .StatusBarXML()
-                                .Finalization(xXMLs)
-                                Log.SaveTextToLog(FnS, "Автоматичне закриття зміни", xxXML, "")
+                                Dim StatusXML As String = .StatusBarXML()
+                                .Finalization(FnXML)
+                                Log.SaveTextToLog(FnS, "Автоматичне закриття зміни", StatusXML, "")
                             End If
                         End If
 
@@ -176,8 +174,8 @@ Public Class Service1
                         ' Next interval is 5 s when this step returns True and the register
                         ' initializes, 3 s when it does not initialize, and 1 s when the step
                         ' returns False.
-                        If Offline1(xXMLs, FnS, FnP.TIN, FnP.PathBase, FnP.MinNumber, FnP.MaxNumber) Then
-                            If .Initialization(xXMLs) Then
+                        If Offline1(FnXML, FnS, FnP.TIN, FnP.PathBase, FnP.MinNumber, FnP.MaxNumber) Then
+                            If .Initialization(FnXML) Then
                                 Timer1.Interval = 5000
                             Else
                                 Timer1.Interval = 3000
@@ -188,8 +186,8 @@ Public Class Service1
                         t1 += 1
                     End If
                 Else
-                    Dim xXMLs As String = "<InputParameters><Parameters FN='" & .StatusFN & "'/></InputParameters>"
-                    .Finalization(xXMLs)
+                    Dim FnXML As String = "<InputParameters><Parameters FN='" & .StatusFN & "'/></InputParameters>"
+                    .Finalization(FnXML)
                     Timer1.Interval = 1000
                 End If
             End If
@@ -238,10 +236,8 @@ Public Class Service1
     ''' Same steps as Timer1_Tick for group 2, started only when the command line selects group 2.
     ''' </summary>
     Private Sub Timer2_Tick(sender As Object, e As EventArgs) Handles Timer2.Elapsed
-        Dim tn As DateTime = DateTime.Now
-        Dim j As Integer = tn.Year
         Dim p As String
-        Log.PathFile = MyDoc() + "\WebCheck\Temp\log_" + j.ToString + ".txt"
+        Log.PathFile = MyDoc() + "\WebCheck\Temp\log_" + DateTime.Now.Year.ToString + ".txt"
         p = MyDoc() + "\WebCheck\Temp\log_" + (DateTime.Now.Year - 2).ToString() + ".txt"
         If File.Exists(p) Then File.Delete(p)
 
@@ -252,27 +248,27 @@ Public Class Service1
                 If .StatusFN = "" Then
                     Dim FnS As String = Pull(2).NextFn
                     If FnS <> "" Then
-                        Dim xXMLs As String = "<InputParameters><Parameters FN='" & FnS & "'/></InputParameters>"
+                        Dim FnXML As String = "<InputParameters><Parameters FN='" & FnS & "'/></InputParameters>"
                         If CloseShift(FnS, 2) Then
                             .ServerSetGet.TypWork = 2019
-                            If .Initialization(xXMLs) Then
-                                Dim xxXMLs As String
+                            If .Initialization(FnXML) Then
+                                Dim ZReportXML As String
                                 If f.IntegerGetFn(FnS, "shiftCashInOut") = 1 Then
-                                    xxXMLs = "<InputParameters><Parameters FN='" & FnS & "' Operatorid='' shiftCashInOut='1'/></InputParameters>"
+                                    ZReportXML = "<InputParameters><Parameters FN='" & FnS & "' Operatorid='' shiftCashInOut='1'/></InputParameters>"
                                 Else
-                                    xxXMLs = "<InputParameters><Parameters FN='" & FnS & "' Operatorid=''/></InputParameters>"
+                                    ZReportXML = "<InputParameters><Parameters FN='" & FnS & "' Operatorid=''/></InputParameters>"
                                 End If
-                                .ReportZ(xxXMLs)
-                                Dim xxXML As String = .StatusBarXML()
-                                .Finalization(xXMLs)
-                                Log.SaveTextToLog(FnS, "Автоматичне закриття зміни", xxXML, "")
+                                .ReportZ(ZReportXML)
+                                Dim StatusXML As String = .StatusBarXML()
+                                .Finalization(FnXML)
+                                Log.SaveTextToLog(FnS, "Автоматичне закриття зміни", StatusXML, "")
                             End If
                         End If
                         Dim FnP As rFN
                         .ServerSetGet.TypWork = 2020
                         FnP = Pull(2).PathFn(FnS)
-                        If Offline2(xXMLs, FnS, FnP.TIN, FnP.PathBase, FnP.MinNumber, FnP.MaxNumber) Then
-                            If .Initialization(xXMLs) Then
+                        If Offline2(FnXML, FnS, FnP.TIN, FnP.PathBase, FnP.MinNumber, FnP.MaxNumber) Then
+                            If .Initialization(FnXML) Then
                                 Timer2.Interval = 5000
                             Else
                                 Timer2.Interval = 3000
@@ -283,8 +279,8 @@ Public Class Service1
                         t2 += 1
                     End If
                 Else
-                    Dim xXMLs As String = "<InputParameters><Parameters FN='" & .StatusFN & "'/></InputParameters>"
-                    .Finalization(xXMLs)
+                    Dim FnXML As String = "<InputParameters><Parameters FN='" & .StatusFN & "'/></InputParameters>"
+                    .Finalization(FnXML)
                     Timer2.Interval = 1000
                 End If
             End If
@@ -328,10 +324,8 @@ Public Class Service1
     ''' Same steps as Timer1_Tick for group 3, started only when the command line selects group 3.
     ''' </summary>
     Private Sub Timer3_Tick(sender As Object, e As EventArgs) Handles Timer3.Elapsed
-        Dim tn As DateTime = DateTime.Now
-        Dim j As Integer = tn.Year
         Dim p As String
-        Log.PathFile = MyDoc() + "\WebCheck\Temp\log_" + j.ToString + ".txt"
+        Log.PathFile = MyDoc() + "\WebCheck\Temp\log_" + DateTime.Now.Year.ToString + ".txt"
         p = MyDoc() + "\WebCheck\Temp\log_" + (DateTime.Now.Year - 2).ToString() + ".txt"
         If File.Exists(p) Then File.Delete(p)
 
@@ -342,27 +336,27 @@ Public Class Service1
                 If .StatusFN = "" Then
                     Dim FnS As String = Pull(3).NextFn
                     If FnS <> "" Then
-                        Dim xXMLs As String = "<InputParameters><Parameters FN='" & FnS & "'/></InputParameters>"
+                        Dim FnXML As String = "<InputParameters><Parameters FN='" & FnS & "'/></InputParameters>"
                         If CloseShift(FnS, 3) Then
                             .ServerSetGet.TypWork = 2019
-                            If .Initialization(xXMLs) Then
-                                Dim xxXMLs As String
+                            If .Initialization(FnXML) Then
+                                Dim ZReportXML As String
                                 If f.IntegerGetFn(FnS, "shiftCashInOut") = 1 Then
-                                    xxXMLs = "<InputParameters><Parameters FN='" & FnS & "' Operatorid='' shiftCashInOut='1'/></InputParameters>"
+                                    ZReportXML = "<InputParameters><Parameters FN='" & FnS & "' Operatorid='' shiftCashInOut='1'/></InputParameters>"
                                 Else
-                                    xxXMLs = "<InputParameters><Parameters FN='" & FnS & "' Operatorid=''/></InputParameters>"
+                                    ZReportXML = "<InputParameters><Parameters FN='" & FnS & "' Operatorid=''/></InputParameters>"
                                 End If
-                                .ReportZ(xxXMLs)
-                                Dim xxXML As String = .StatusBarXML()
-                                .Finalization(xXMLs)
-                                Log.SaveTextToLog(FnS, "Автоматичне закриття зміни", xxXML, "")
+                                .ReportZ(ZReportXML)
+                                Dim StatusXML As String = .StatusBarXML()
+                                .Finalization(FnXML)
+                                Log.SaveTextToLog(FnS, "Автоматичне закриття зміни", StatusXML, "")
                             End If
                         End If
                         Dim FnP As rFN
                         .ServerSetGet.TypWork = 2020
                         FnP = Pull(3).PathFn(FnS)
-                        If Offline3(xXMLs, FnS, FnP.TIN, FnP.PathBase, FnP.MinNumber, FnP.MaxNumber) Then
-                            If .Initialization(xXMLs) Then
+                        If Offline3(FnXML, FnS, FnP.TIN, FnP.PathBase, FnP.MinNumber, FnP.MaxNumber) Then
+                            If .Initialization(FnXML) Then
                                 Timer3.Interval = 5000
                             Else
                                 Timer3.Interval = 3000
@@ -373,8 +367,8 @@ Public Class Service1
                         t3 += 1
                     End If
                 Else
-                    Dim xXMLs As String = "<InputParameters><Parameters FN='" & .StatusFN & "'/></InputParameters>"
-                    .Finalization(xXMLs)
+                    Dim FnXML As String = "<InputParameters><Parameters FN='" & .StatusFN & "'/></InputParameters>"
+                    .Finalization(FnXML)
                     Timer3.Interval = 1000
                 End If
             End If
@@ -425,11 +419,10 @@ Public Class Service1
         ' The stored day starts as "0", so the first tick after the list is loaded can close the
         ' shift.
         If Pull(ePullN).ShiftDayFn(eFn) <> DateTime.Now.Day.ToString() Then
-            Dim t3 As String = f.StringGetFn(eFn, "shiftclosetime")
-            ' CInt rounds the minutes, so 22:00:40 counts as 1321.
-            Dim t As String = CInt(DateTime.Now.TimeOfDay.TotalMinutes).ToString()
-            If IsNumeric(t3) Then
-                If CInt(t) > CInt(t3) Then
+            Dim closeTime As String = f.StringGetFn(eFn, "shiftclosetime")
+            If IsNumeric(closeTime) Then
+                ' CInt rounds the minutes, so 22:00:40 counts as 1321.
+                If CInt(DateTime.Now.TimeOfDay.TotalMinutes) > CInt(closeTime) Then
                     ' Today is recorded before the Z report runs, so if Initialization then fails
                     ' there is no second attempt that day.
                     Pull(ePullN).ShiftDayFn(eFn, True)
@@ -456,16 +449,16 @@ Public Class Service1
                 If Val(s("Fns", j.ToString)) <> 0 Then
                     Fn = s("Fns", j.ToString()).Trim
                     If s.ItemFN(Fn, "On") = "0" Then Continue For
-                    Dim jj As String = s.ItemFN(Fn, "Pull")
-                    Dim p1 As Integer = 1
-                    If IsNumeric(jj) Then p1 = jj
+                    Dim sPull As String = s.ItemFN(Fn, "Pull")
+                    Dim nPull As Integer = 1
+                    If IsNumeric(sPull) Then nPull = sPull
                     ' A Pull value outside 1 to 3 or non-numeric goes to group 1, and in normal
                     ' mode every register does. Pull=3 lands in group 3 only when started with
                     ' argument 3. Registers in a group whose timer is not started are loaded but
                     ' never processed.
-                    If p1 < 1 Or p1 > 3 Then p1 = 1
-                    If SendOfflineN = 0 Then p1 = 1
-                    Pull(p1).AddFn(Fn, s.ItemFN(Fn, "TIN"), s.ItemFN(Fn, "Path"), s.ItemFN(Fn, "OfflineMin"), s.ItemFN(Fn, "OfflineMax"))
+                    If nPull < 1 Or nPull > 3 Then nPull = 1
+                    If SendOfflineN = 0 Then nPull = 1
+                    Pull(nPull).AddFn(Fn, s.ItemFN(Fn, "TIN"), s.ItemFN(Fn, "Path"), s.ItemFN(Fn, "OfflineMin"), s.ItemFN(Fn, "OfflineMax"))
                 End If
             Next
         End If
